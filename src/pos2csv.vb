@@ -91,6 +91,10 @@ Public Class pos2csv
         Application.DoEvents()
         ' Load blocks for 3 seconds while the splash dialog runs on its own thread.
         Threading.Thread.Sleep(3000) 'the thread sleeps for 3 seconds
+        ' Closed on its own thread first: under Mono an aborted modal loop leaves the splash open
+        ' and every other form disabled.
+        Dim splash_form As Form = Application.OpenForms("start_info")
+        splash_form.Invoke(New MethodInvoker(AddressOf splash_form.Close))
         splash.Abort()
 
         Me.Activate()

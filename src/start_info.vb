@@ -1,0 +1,8 @@
+Public Class start_info
+
+    Private Sub start_info_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' this program's assembly: My.Application.Info describes the host's when a host program loads it
+        Dim info As New ApplicationServices.AssemblyInfo(GetType(start_info).Assembly)
+        lbl_title.Text = info.Title & vbCrLf & "Version " & info.Version.ToString
+    End Sub
+End Class
