@@ -120,7 +120,6 @@ Namespace NXOpen
         End Enum
 
         Public Enum Response
-            Back = 1
             Cancel = 2
             Ok = 3
         End Enum
