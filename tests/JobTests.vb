@@ -14,36 +14,31 @@ Public Class JobTests
         Session.GetSession.Parts.Work = If(partFile Is Nothing, Nothing, Part.Open(partFile))
         Dim index = 0
         Dim answered As New List(Of Form)
-        Dim failure As Exception = Nothing
-        Dim deadline = Now.AddSeconds(60)
+        Dim deadline = Now.AddSeconds(20)
         ' the first tick comes after the 3 seconds that Load waits for the splash
         Dim timer As New Timer With {.Interval = 3000}
         AddHandler timer.Tick,
             Sub()
                 timer.Interval = 100
+                If Now > deadline Then Throw New TimeoutException("step " & index & " never ran")
                 Dim top = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Visible AndAlso Not answered.Contains(f))
-                If top Is Nothing Then Return
-                If failure Is Nothing AndAlso Now > deadline Then failure = New TimeoutException("step " & index & " never ran")
-                If failure IsNot Nothing Then
-                    top.Close()
-                ElseIf index < steps.Length Then
-                    Dim current = index
-                    index += 1
-                    Try
-                        If Not steps(current)(top) Then
-                            index = current
-                        ElseIf top.Name <> "pos2csv" Then
-                            answered.Add(top)
-                        End If
-                    Catch ex As Exception
-                        failure = ex
-                    End Try
+                If top Is Nothing OrElse index = steps.Length Then Return
+                Dim current = index
+                index += 1
+                If Not steps(current)(top) Then
+                    index = current
+                ElseIf top.Name <> "pos2csv" Then
+                    answered.Add(top)
                 End If
             End Sub
         timer.Start()
-        pos2csv.pos2csv.Main()
-        timer.Dispose()
-        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
+        ' a failed step ends Main with its exception
+        Application.SetUnhandledExceptionMode(UnhandledExceptionMode.ThrowException)
+        Try
+            pos2csv.pos2csv.Main()
+        Finally
+            timer.Dispose()
+        End Try
         Assert.That(index, [Is].EqualTo(steps.Length), "steps left when the program ended")
     End Sub
 
