@@ -44,17 +44,17 @@ Public Class JobTests
 
     ' a step on the main window
     Private Function OnMain(check As Action(Of Form)) As Func(Of Form, Boolean)
-        Return Function(f)
-                   If f.Name <> "pos2csv" Then Return False
-                   check(f)
-                   Return True
-               End Function
+        Return OnWindow(False, check)
     End Function
 
     ' a step on a dialog
     Private Function OnDialog(check As Action(Of Form)) As Func(Of Form, Boolean)
+        Return OnWindow(True, check)
+    End Function
+
+    Private Function OnWindow(dialog As Boolean, check As Action(Of Form)) As Func(Of Form, Boolean)
         Return Function(f)
-                   If f.Name = "pos2csv" Then Return False
+                   If (f.Name <> "pos2csv") <> dialog Then Return False
                    check(f)
                    Return True
                End Function
