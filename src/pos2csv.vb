@@ -40,7 +40,7 @@ Public Class pos2csv
 
     Private Sub btn_loc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_loc.Click
         Dim point_prompt As String = "Select a location"
-        Dim form_ptr(2) As Double
+        Dim coords(2) As Double
         Dim origin As UFUi.PointBaseMethod = UFUi.PointBaseMethod.PointInferred
 
         Me.Visible = False
@@ -49,18 +49,18 @@ Public Class pos2csv
         Dim jnk_tag As Tag
         Dim jnk_int As Integer
         Do
-            ufs.Ui.PointConstruct(point_prompt, origin, jnk_tag, form_ptr, jnk_int)
+            ufs.Ui.PointConstruct(point_prompt, origin, jnk_tag, coords, jnk_int)
             ' Only response 2 adds a row and prompts again. Any other response, such as Cancel,
             ' ends the loop.
             If jnk_int = 2 Then
                 If chk_wcs.Checked = True Then
-                    map2wcs(form_ptr)
+                    map2wcs(coords)
                 End If
                 ' The first entry fills the zero-width dummy column. Indices 1 to 3 hold X, Y and
                 ' Z, and index 4 holds the name, which btn_write_Click reads back.
-                Dim item_str() As String = {"", form_ptr(0).ToString(Me.fmt), _
-                                            form_ptr(1).ToString(Me.fmt), _
-                                            form_ptr(2).ToString(Me.fmt), ""}
+                Dim item_str() As String = {"", coords(0).ToString(Me.fmt), _
+                                            coords(1).ToString(Me.fmt), _
+                                            coords(2).ToString(Me.fmt), ""}
                 Dim item = New ListViewItem(item_str)
                 lsv.Items.Add(item)
             End If
@@ -181,7 +181,7 @@ Public Class pos2csv
         'hide dialog, flag to set to return modal
         Me.Visible = False
         Dim feature As Tag
-        Dim form_ptr(2) As Double
+        Dim coords(2) As Double
         Dim ret_value() As NXObject = sel_obj_multi_maskfilt()
         If ret_value Is Nothing Then
             Me.Visible = True
@@ -190,9 +190,9 @@ Public Class pos2csv
 
         ' The selection mask admits only point types, so every returned object is cast to Point.
         For Each _object As Point In ret_value
-            form_ptr(0) = _object.Coordinates.X
-            form_ptr(1) = _object.Coordinates.Y
-            form_ptr(2) = _object.Coordinates.Z
+            coords(0) = _object.Coordinates.X
+            coords(1) = _object.Coordinates.Y
+            coords(2) = _object.Coordinates.Z
             Dim pt_name As String = _object.Name
 
             Dim _bool As Boolean
@@ -209,10 +209,10 @@ Public Class pos2csv
 
             'convert to wcs
             If chk_wcs.Checked = True Then
-                map2wcs(form_ptr)
+                map2wcs(coords)
             End If
 
-            Dim item_str() As String = {"", form_ptr(0).ToString(Me.fmt), form_ptr(1).ToString(Me.fmt), form_ptr(2).ToString(Me.fmt), pt_name}
+            Dim item_str() As String = {"", coords(0).ToString(Me.fmt), coords(1).ToString(Me.fmt), coords(2).ToString(Me.fmt), pt_name}
             Dim item = New ListViewItem(item_str)
             lsv.Items.Add(item)
         Next
@@ -255,22 +255,22 @@ Public Class pos2csv
     ''' text, so each toggle can add rounding error of up to 0.0000005 per coordinate.
     ''' </summary>
     Private Sub chk_wcs_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chk_wcs.CheckedChanged
-        Dim form_ptr(2) As Double
+        Dim coords(2) As Double
         Dim Item As ListViewItem
         For Each Item In lsv.Items
             ' The implicit Double conversion reads the text with the current culture, the same
             ' culture that ToString(fmt) used to write it.
-            form_ptr(0) = Item.SubItems(1).Text
-            form_ptr(1) = Item.SubItems(2).Text
-            form_ptr(2) = Item.SubItems(3).Text
+            coords(0) = Item.SubItems(1).Text
+            coords(1) = Item.SubItems(2).Text
+            coords(2) = Item.SubItems(3).Text
             If chk_wcs.Checked = True Then
-                map2wcs(form_ptr)
+                map2wcs(coords)
             Else
-                map2abs(form_ptr)
+                map2abs(coords)
             End If
-            Item.SubItems(1).Text = form_ptr(0).ToString(Me.fmt)
-            Item.SubItems(2).Text = form_ptr(1).ToString(Me.fmt)
-            Item.SubItems(3).Text = form_ptr(2).ToString(Me.fmt)
+            Item.SubItems(1).Text = coords(0).ToString(Me.fmt)
+            Item.SubItems(2).Text = coords(1).ToString(Me.fmt)
+            Item.SubItems(3).Text = coords(2).ToString(Me.fmt)
         Next
     End Sub
 End Class
