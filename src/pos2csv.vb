@@ -41,18 +41,18 @@ Public Class pos2csv
     Private Sub btn_loc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_loc.Click
         Dim point_prompt As String = "Select a location"
         Dim coords(2) As Double
-        Dim origin As UFUi.PointBaseMethod = UFUi.PointBaseMethod.PointInferred
+        Dim base_method As UFUi.PointBaseMethod = UFUi.PointBaseMethod.PointInferred
 
         Me.Visible = False
         ' Access stays locked while the form is hidden and is unlocked only after the loop ends.
         ufs.Ui.LockUgAccess(UFConstants.UF_UI_FROM_CUSTOM)
         Dim jnk_tag As Tag
-        Dim jnk_int As Integer
+        Dim response As Integer
         Do
-            ufs.Ui.PointConstruct(point_prompt, origin, jnk_tag, coords, jnk_int)
+            ufs.Ui.PointConstruct(point_prompt, base_method, jnk_tag, coords, response)
             ' Only response 2 adds a row and prompts again. Any other response, such as Cancel,
             ' ends the loop.
-            If jnk_int = 2 Then
+            If response = 2 Then
                 If chk_wcs.Checked = True Then
                     map2wcs(coords)
                 End If
@@ -64,7 +64,7 @@ Public Class pos2csv
                 Dim item = New ListViewItem(item_str)
                 lsv.Items.Add(item)
             End If
-        Loop While jnk_int = 2
+        Loop While response = 2
         ufs.Ui.UnlockUgAccess(UFConstants.UF_UI_FROM_CUSTOM)
         Me.Visible = True
     End Sub
