@@ -189,20 +189,20 @@ Public Class pos2csv
         End If
 
         ' The selection mask admits only point types, so every returned object is cast to Point.
-        For Each _object As Point In ret_value
-            coords(0) = _object.Coordinates.X
-            coords(1) = _object.Coordinates.Y
-            coords(2) = _object.Coordinates.Z
-            Dim pt_name As String = _object.Name
+        For Each pnt As Point In ret_value
+            coords(0) = pnt.Coordinates.X
+            coords(1) = pnt.Coordinates.Y
+            coords(2) = pnt.Coordinates.Z
+            Dim pt_name As String = pnt.Name
 
-            Dim _bool As Boolean
-            ufs.So.IsSo(_object.Tag, _bool)
+            Dim is_smart As Boolean
+            ufs.So.IsSo(pnt.Tag, is_smart)
 
             ' For a smart object, the name shown is the owning feature's name instead of the
             ' point's own name.
-            If _bool Then
+            If is_smart Then
                 ' get obj parent name
-                ufs.Modl.AskObjectFeat(_object.Tag, feature)
+                ufs.Modl.AskObjectFeat(pnt.Tag, feature)
                 Dim feat_name As String = ""
                 ufs.Modl.AskFeatName(feature, pt_name)
             End If
