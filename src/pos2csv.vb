@@ -203,7 +203,6 @@ Public Class pos2csv
             If is_smart Then
                 ' get obj parent name
                 ufs.Modl.AskObjectFeat(pnt.Tag, feature)
-                Dim feat_name As String = ""
                 ufs.Modl.AskFeatName(feature, pt_name)
             End If
 
