@@ -241,9 +241,9 @@ Public Class pos2csv
                                 keep_highlighting, _
                                 ugsel, _
                                 ret_value)
-        ' Only a response above 2 returns the selection. Otherwise the result is Nothing and the
+        ' Only a response above Cancel returns the selection. Otherwise the result is Nothing and the
         ' caller shows the form again.
-        If resp > 2 Then
+        If resp > Selection.Response.Cancel Then
             Return ret_value
         End If
         Return Nothing
